@@ -55,7 +55,11 @@ Public Class frmGongJu
         ' The list is read from tempdb..TST, so the check script must create or refill that table
         ' before this select runs.
         SQLinfo = "select * from tempdb..TST"
-        Me.DBBrow(SQLinfo)
+        If Me.DBBrow(SQLinfo) = False Then
+            lbMsg.ForeColor = ErrColor
+            lbMsg.Text = clsCN.ErrMsg
+            Return False
+        End If
         Return True
     End Function
 
@@ -123,12 +127,13 @@ Public Class frmGongJu
         cn = clsCN.ConnSQL()
         da = clsCN.GetDA(SQLString, "tablename")
 
-        ' When no adapter comes back, DS and the grid keep their earlier contents.
+        ' When no adapter comes back, DS and the grid keep their earlier contents and False is returned.
         If da Is Nothing Then Exit Function
 
         DS = clsCN.GetDSWithDA(da, "tablename")
         clsCN.BindDataGrid(DG, DS, "tablename")
         SHowDGCaption("最大单据号校对列表")
+        Return True
     End Function
 
     Private Sub btQuXiao_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btQuXiao.Click

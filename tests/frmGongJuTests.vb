@@ -83,6 +83,22 @@ Public Class frmGongJuTests
         Assert.False(f.Controls("btSHuaXin").Enabled)
     End Sub
 
+    <Fact> Sub ServerLostBeforeTheListShowsTheErrorAndDisablesTheButtons()
+        Dim cn = clsCN.ConnSQL(), erp = cn.ConnectionString
+        AddHandler f.Controls("lbMsg").TextChanged, Sub()
+                                                        cn.Close()
+                                                        cn.ConnectionString = "Data Source=127.0.0.1,1;Connect Timeout=1"
+                                                    End Sub
+        Try
+            f.Show()
+            Assert.Equal(Color.Red, f.Controls("lbMsg").ForeColor)
+            Assert.False(f.Controls("btQueDing").Enabled)
+            Assert.False(f.Controls("btSHuaXin").Enabled)
+        Finally
+            cn.ConnectionString = erp
+        End Try
+    End Sub
+
     <Fact> Sub FormatSetsWidthsAndRightAlignsIntegers()
         f.Show()
         Dim cols = Grid.TableStyles("tablename").GridColumnStyles
