@@ -30,10 +30,9 @@ Public Class frmGongJu
     End Sub
 
     Private Function JianCe() As Boolean
-        Dim cn As New SqlClient.SqlConnection
         Dim strSQL As String
 
-        cn = clsCN.ConnSQL()
+        clsCN.ConnSQL()
         strSQL = GetSysPath() + "bin\校验脚本.sql"
 
         ' Dir returns an empty string when the file does not exist.
@@ -120,11 +119,10 @@ Public Class frmGongJu
     End Sub
 
     Private Function DBBrow(ByVal SQLString As String) As Boolean
-        Dim cn As New SqlClient.SqlConnection
-        Dim da As New SqlClient.SqlDataAdapter
+        Dim da As SqlClient.SqlDataAdapter
 
 
-        cn = clsCN.ConnSQL()
+        clsCN.ConnSQL()
         da = clsCN.GetDA(SQLString, "tablename")
 
         ' When no adapter comes back, DS and the grid keep their earlier contents and False is returned.
@@ -155,7 +153,7 @@ Public Class frmGongJu
             Exit Sub
         End If
 
-        Dim cn As New SqlClient.SqlConnection
+        Dim cn As SqlClient.SqlConnection
         cn = clsCN.ConnSQL()
         strSQL = GetSysPath() + "bin\订正脚本.sql"
 
