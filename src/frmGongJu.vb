@@ -72,9 +72,9 @@ Public Class frmGongJu
         Dim i, m_col As Integer
         Dim tbs = New DataGridTableStyle()
         ' Widths and formats are matched to columns by position. With "120,100,100", a fourth
-        ' column makes TripCol(3) fail, and the Catch leaves that column at its default style.
+        ' column makes strWidthValue(3) fail, and the Catch leaves that column at its default style.
         Dim column(DS.Tables(tblName).Columns.Count - 1) As DataGridTextBoxColumn
-        Dim TripCol() As String = Split(ColWidth, ",")
+        Dim strWidthValue() As String = Split(ColWidth, ",")
         Dim strFormatValue() As String = Split(ColFormat, ",")
         tbs.MappingName = tblName
         tbs.BackColor = Color.WhiteSmoke
@@ -83,7 +83,7 @@ Public Class frmGongJu
             Try
                 column(m_col) = tbs.GridColumnStyles(DS.Tables(tblName).Columns(m_col).ColumnName)
                 ' Val of an empty entry gives 0, so a width written as "" hides the column.
-                column(m_col).Width = Val(TripCol(m_col))
+                column(m_col).Width = Val(strWidthValue(m_col))
                 If strFormatValue(m_col) <> "" Then
                     column(m_col).Format = strFormatValue(m_col)
                 End If
