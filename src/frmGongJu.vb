@@ -69,7 +69,7 @@ Public Class frmGongJu
         'ColWidth: 列宽度文本，用,分割，
         '          如 ColWidth="100,100,200,200,"
         'ColFormat:数据格式，用,分割，如 ",,,,yyyyMMdd,"
-        Dim i, m_col As Integer
+        Dim m_col As Integer
         Dim tbs = New DataGridTableStyle()
         ' Widths and formats are matched to columns by position. With "120,100,100", a fourth
         ' column makes strWidthValue(3) fail, and the Catch leaves that column at its default style.
