@@ -126,7 +126,7 @@ Public Class frmGongJu
         da = clsCN.GetDA(SQLString, "tablename")
 
         ' When no adapter comes back, DS and the grid keep their earlier contents and False is returned.
-        If da Is Nothing Then Exit Function
+        If da Is Nothing Then Return False
 
         DS = clsCN.GetDSWithDA(da, "tablename")
         clsCN.BindDataGrid(DG, DS, "tablename")
