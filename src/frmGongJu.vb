@@ -30,18 +30,18 @@ Public Class frmGongJu
     End Sub
 
     Private Function JianCe() As Boolean
-        Dim strSQL As String
+        Dim strSQLFile As String
 
         clsCN.ConnSQL()
-        strSQL = GetSysPath() + "bin\校验脚本.sql"
+        strSQLFile = GetSysPath() + "bin\校验脚本.sql"
 
         ' Dir returns an empty string when the file does not exist.
-        If Dir(strSQL) = "" Then
+        If Dir(strSQLFile) = "" Then
             lbMsg.ForeColor = ErrColor
-            lbMsg.Text = "文件[" + strSQL + "]未找到。"
+            lbMsg.Text = "文件[" + strSQLFile + "]未找到。"
             Return False
         Else
-            If clsCN.ExecSQLFile(strSQL) = True Then
+            If clsCN.ExecSQLFile(strSQLFile) = True Then
                 lbMsg.ForeColor = OKColor
                 lbMsg.Text = "检测完毕。"
             Else
@@ -144,7 +144,7 @@ Public Class frmGongJu
     End Sub
 
     Private Sub btQueDing_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btQueDing.Click
-        Dim strSQL As String
+        Dim strSQLFile As String
 
         ' DS holds the result of the last check. With no rows, the correction script is never run.
         If DS.Tables(0).Rows.Count = 0 Then
@@ -155,16 +155,16 @@ Public Class frmGongJu
 
         Dim cn As SqlClient.SqlConnection
         cn = clsCN.ConnSQL()
-        strSQL = GetSysPath() + "bin\订正脚本.sql"
+        strSQLFile = GetSysPath() + "bin\订正脚本.sql"
 
-        If Dir(strSQL) = "" Then
+        If Dir(strSQLFile) = "" Then
             lbMsg.ForeColor = ErrColor
-            lbMsg.Text = "文件[" + strSQL + "]文件未找到，修复失败。"
+            lbMsg.Text = "文件[" + strSQLFile + "]文件未找到，修复失败。"
             Exit Sub
         Else
             ' The list is not reloaded after a repair; refresh runs the check again to show what
             ' remains.
-            If clsCN.ExecSQLFile(strSQL) = True Then
+            If clsCN.ExecSQLFile(strSQLFile) = True Then
                 lbMsg.ForeColor = OKColor
                 lbMsg.Text = "修复完成。"
             Else
